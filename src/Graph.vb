@@ -1,0 +1,223 @@
+Public Class Graph
+
+    Private Data() As graphStruct
+    Private MinX, MaxX, MinY, MaxY As Single
+    Private maxI As Short
+    Private RulerYstep As Short
+    Private rulerXname, rulerYname As String
+    Public Gname As String
+
+    Private bmp As Bitmap
+    Private g As Graphics
+    Private Brushes As New SolidBrush(Color.Black)
+    Private pens As New Pen(Color.Black)
+    Private Marginx As Short = 40
+    Private Marginy As Short = 30
+    Private lastx, lasty As Single
+    Private frm As Form1
+    Private tleft, ttop As Short
+    Private bMouseDown As Boolean
+    Private sdMean As Single
+    Private f As System.Drawing.Font
+    Private pnt(20) As MeasurementPoint
+    Private pntI As Short
+
+    Public Sub New(ByVal Name As String, ByVal width As Short, ByVal height As Short, ByVal tData() As graphStruct, ByVal tMinX As Single, ByVal tMaxX As Single, _
+                    ByVal tMinY As Single, ByVal tMaxY As Single, ByVal tmaxI As Short, ByVal trulerystep As Short, ByVal trulerx As String, _
+                    ByVal trulery As String, ByVal gleft As Short, ByVal gtop As Short, ByVal tFont As Font, ByVal tfrm As Form1)
+        MyBase.New()
+        f = tFont
+        WeightLabel.ForeColor = Color.Black
+        WeightLabel.BackColor = Color.LightGray
+        WeightLabel.Location = New System.Drawing.Point(55, 20)
+        WeightLabel.Size = New System.Drawing.Size(100, 14)
+        WeightLabel.Text = "Length:"
+        WeightLabel.Visible = False
+        frm = tfrm
+        lblAge.ForeColor = Color.Black
+        lblAge.Location = New System.Drawing.Point(55, 6)
+        lblAge.Size = New System.Drawing.Size(70, 14)
+        lblAge.Text = "Age:"
+        lblAge.BackColor = Color.LightGray
+        lblAge.Visible = False
+
+        Me.Controls.Add(WeightLabel)
+        Me.Controls.Add(lblAge)
+
+        RulerYstep = trulerystep
+
+        rulerXname = trulerx
+        rulerYname = trulery
+        Gname = Name
+        Me.Top = CInt(gtop)
+        Me.Width = CInt(width)
+        Me.Height = CInt(height)
+        MaxX = tMaxX : MaxY = tMaxY
+        MinX = tMinX : MinY = tMinY
+        maxI = tmaxI
+        Data = tData
+        tleft = gleft : ttop = gtop
+        sdMean = Data(0).StandardDeviation
+    End Sub
+
+
+    Public Sub DrawGraph()
+
+        bmp = New Bitmap(Me.Width, Me.Height)
+        g = Graphics.FromImage(bmp)
+        Dim b As New SolidBrush(Color.LightGray)
+        g.FillRectangle(b, 0, 0, Me.Width, Me.Height)
+        b.Dispose()
+        drawGRAPHout()
+        drawGraphIn()
+        Dim i As Short
+        For i = 0 To pntI - 1
+            DrawPoint(Me.pnt(i).Age, Me.pnt(i).Length)
+        Next
+    End Sub
+
+    Private Sub drawGraphIn()
+        Dim i As Short
+        Dim inc As Short = 1
+        Dim sdtop, sdbtm, y As Single
+        Dim lSDtop As New Pen(Color.Black)
+        Dim lSDbtm As New Pen(Color.DimGray)
+        Dim x1, y11, sdtop1, sdbtm1 As Single
+        While i < maxI + inc
+            If i > maxI Then i = maxI
+            Dim x As Single = ((Data(i).Week - MinX) / (MaxX - MinX) * (Me.Width - Marginx) + Marginx)
+            y = Me.Height - Marginy - ((Data(i).length - MinY) / (MaxY - MinY) * (Me.Height - Marginy))
+            sdtop = Me.Height - Marginy - ((Data(i).length * (1 + sdMean / 100) - MinY) / (MaxY - MinY) * (Me.Height - Marginy))
+            sdbtm = Me.Height - Marginy - ((Data(i).length * (1 - sdMean / 100) - MinY) / (MaxY - MinY) * (Me.Height - Marginy))
+            If Data(i).Week > MinX Then
+                inc = 2
+                If x1 > 0 And y11 > 0 Then
+                    g.DrawLine(lSDtop, CInt(x), CInt(y), CInt(x1), CInt(y11))
+                    g.DrawLine(lSDbtm, CInt(x), CInt(sdtop), CInt(x1), CInt(sdtop1))
+                    g.DrawLine(lSDbtm, CInt(x), CInt(sdbtm), CInt(x1), CInt(sdbtm1))
+                End If
+
+            End If
+            If Data(i).Week > MaxX Then Exit While
+            x1 = x : y11 = y : sdtop1 = sdtop : sdbtm1 = sdbtm
+            i += inc
+        End While
+        lSDbtm.Dispose() : lSDtop.Dispose()
+    End Sub
+
+    Private Sub Graph_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+
+        e.Graphics.DrawImage(bmp, 0, 0)
+
+    End Sub
+
+    Private Sub drawGRAPHout()
+        Dim l1 As New Pen(Color.Black)
+        Dim l2 As New Pen(Color.DarkGray)
+
+        Dim flag1 As Boolean
+
+        flag1 = True
+
+        g.DrawLine(l1, Marginx, Me.Height - Marginy, Me.Width, Me.Height - Marginy)
+        ' vertical line
+        g.DrawLine(l1, Marginx, Me.Height - Marginy, Marginx, 0)
+
+        l1.Color = Color.Black
+
+        Dim x3 As Single
+        For lSet As Single = 16 To 40
+            x3 = (Marginx + (((lSet - 16) / 24.8) * (Me.Width - Marginx)))
+            g.DrawLine(pens, CInt(x3), Me.Height - Marginy, CInt(x3), Me.Height - Marginy + 5)
+            If lSet / 4 = Math.Round(lSet / 4) Then
+                g.DrawString(lSet.ToString, f, Brushes, CSng(x3 - 8), CSng(Me.Height - Marginy + 8))
+                If lSet > MinX Then g.DrawLine(l2, CInt(x3), Me.Height - Marginy - 1, CInt(x3), 0)
+            End If
+        Next
+        For y As Single = MinY To MaxY Step RulerYstep
+            Dim y2 As Single = (Me.Height - Marginy - (((y - MinY) / (MaxY - MinY)) * (Me.Height - Marginy)))
+            g.DrawLine(pens, Marginx, CInt(y2), Marginx - 5, CInt(y2))
+            If flag1 And y < MaxY Then
+                g.DrawString(y.ToString, f, Brushes, (Marginx - 6 - y.ToString.Length * 8), y2 - 6)
+                If y > MinY Then g.DrawLine(l2, Marginx + 1, CInt(y2), Me.Width, CInt(y2))
+                flag1 = False
+            Else
+                flag1 = True
+            End If
+        Next
+
+        l1.Dispose() : l2.Dispose()
+        Me.Refresh()
+
+    End Sub
+
+    Public Function MarkPoint(ByVal Age As Single, ByVal Length As Single) As String
+        If pntI = 20 Then pntI = 0
+        Me.pnt(pntI).Age = Age
+        Me.pnt(pntI).Length = Length
+        pntI += 1
+        Dim z As String = CheckData(Age, Length)
+        Return z
+    End Function
+
+    Private Sub DrawPoint(ByVal Age As Single, ByVal Length As Single)
+
+        Dim x As Single = (Marginx + (((Age - MinX) / (MaxX - MinX)) * (Me.Width - Marginx)))
+        Dim y As Single = Me.Height - Marginy - (((Length - MinY) / (MaxY - MinY)) * (Me.Height - Marginy))
+
+
+        If lastx > 0 And lasty > 0 Then g.FillEllipse(Brushes, CInt(lastx - 4), CInt(lasty - 4), 8, 8)
+        g.FillEllipse(New SolidBrush(Color.Brown), CInt(x - 4), CInt(y - 4), 8, 8)
+        lastx = x : lasty = y
+        ShowResults(Age, Length)
+    End Sub
+
+    Private Function CheckData(ByVal Age As Single, ByVal length As Single) As String
+        Dim Interp As Single
+        If Age < 16 Or Age > 40 Then
+            If Gname = "Weight" Then
+                Return "Warnings are checked between 16 weeks to 40 weeks."
+            Else
+                Return ""
+            End If
+        End If
+        Dim i As Short
+        While Not (Data(i).Week > Age Or i > maxI)
+            i += 1
+        End While
+        If i = 0 Then Exit Function
+        ' INTERPOLATE
+
+        Interp = Data(i - 1).length + ((Age - Data(i - 1).Week) / (Data(i).Week - Data(i - 1).Week) * (Data(i).length - Data(i - 1).length))
+        If length > Interp * (sdMean / 100 + 1) Then
+            Return Gname & " exceeds 2 SD." & Chr(13) & Chr(10)
+        ElseIf length < Interp * (1 - sdMean / 100) Then
+            Return Gname & " exceeds 2 SD." & Chr(13) & Chr(10)
+        Else
+            Return ""
+        End If
+    End Function
+
+    Private Sub ShowResults(ByVal Age As Single, ByVal Length As Single)
+        lblAge.Visible = True
+        WeightLabel.Visible = True
+        lblAge.Text = "Age: " & CStr(Int(Age)) & " + " & CStr(Math.Round((Age - Int(Age)) * 7))
+        If rulerYname = "g" Then
+            WeightLabel.Text = "Weight: " & CStr(Math.Round(Length)) & " " & rulerYname
+        Else
+            WeightLabel.Text = "Length: " & CStr(Math.Round(Length)) & " " & rulerYname
+        End If
+
+    End Sub
+
+    Private Sub ClearResults()
+        lblAge.Visible = False
+        WeightLabel.Visible = False
+    End Sub
+
+    Public Sub ClearData()
+        ClearResults()
+        lastx = 0 : lasty = 0 : pntI = 0
+    End Sub
+
+End Class
