@@ -99,12 +99,12 @@ Public Class Form1
                 If .SelectionLength = 0 Then
                     c = .SelectionStart
                     .Text = .Text.Insert(c, but.Text)
-                    .SelectionStart = c + but.Text.Length
+                    .Select(c + but.Text.Length, 0)
                 Else
                     c = .SelectionStart
                     .Text = .Text.Remove(c, .SelectionLength)
                     .Text = .Text.Insert(c, but.Text)
-                    .SelectionStart = c + but.Text.Length
+                    .Select(c + but.Text.Length, 0)
                 End If
                 ' Gives focus back to the box so its caret and selection stay visible between
                 ' presses.
@@ -166,15 +166,15 @@ Public Class Form1
                     Else
                         c = .SelectionStart
                         .Text = .Text.Remove(c - 1, 1)
-                        .SelectionStart = c - 1
+                        .Select(c - 1, 0)
                     End If
                 Else
                     c = .SelectionStart
-                    .Text = .Text.Replace(.SelectedText, "")
+                    .Text = .Text.Remove(c, .SelectionLength)
                     If c > 0 Then
-                        .SelectionStart = c
+                        .Select(c, 0)
                     Else
-                        .SelectionStart = 0
+                        .Select(0, 0)
                     End If
                 End If
             Catch
