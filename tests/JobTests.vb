@@ -63,10 +63,10 @@ Public Class JobTests
     <Fact>
     Public Sub ClickingTheWarningsStopsTheBlinking()
         Start()
-        Form.txtResultWeight.Text = "3000"
-        Form.txtResultAge.Text = "30"
-        Click(Form.btnDraw)
-        Assert.Equal("Weight exceeds 2 SD." & vbCrLf, Form.txtWarnings.Text)
+        Form.txtHC.Text = "200"
+        Form.txtAC.Text = "350"
+        Assert.Empty(Click(Form.btnCalc))
+        Assert.Equal("Weight exceeds 2 SD." & vbCrLf & "HC exceeds 2 SD." & vbCrLf & "AC exceeds 2 SD." & vbCrLf, Form.txtWarnings.Text)
         Dim until = DateTime.Now.AddSeconds(3)
         While Form.txtWarnings.BackColor <> Color.Red AndAlso DateTime.Now < until
             Application.DoEvents()
@@ -76,7 +76,7 @@ Public Class JobTests
         Assert.False(Form.Timer.Enabled)
         Assert.Equal(Color.White, Form.txtWarnings.BackColor)
         Assert.Equal(Color.Red, Form.txtWarnings.ForeColor)
-        Assert.True(Form.txtResultWeight.Focused)
+        Assert.True(Form.txtBPD.Focused)
     End Sub
 
     <Fact>

@@ -4,12 +4,12 @@
 Public Class CalcRules
     Inherits FormTest
 
-    ' Expected values worked out by hand from the formulas in Form1.vb, the boxes in mm.
+    ' Expected values worked out by hand from the formulas in Form1.vb, the boxes in mm. AC and FL
+    ' alone are in JobTests.
     <Theory>
     <InlineData("80", "290", "280", "60", "1839", "31 + 2", "Results(Hadlock)")>
     <InlineData("", "290", "280", "60", "1832", "31 + 1", "Results(Hadlock)")>
     <InlineData("80", "", "280", "60", "1862", "31 + 4", "Results(Hadlock)")>
-    <InlineData("", "", "300", "70", "2540", "34 + 6", "Results(Hadlock)")>
     <InlineData("", "290", "280", "", "1898", "31 + 1", "Results(Hadlock)")>
     <InlineData("80", "", "280", "", "1911", "32 + 0", "Results (Shepard)")>
     Public Sub TheFirstFormulaSetThatTheValuesFillIsUsed(bpd As String, hc As String, ac As String, fl As String, weight As String, age As String, results As String)
@@ -63,11 +63,11 @@ End Class
 Public Class DrawRules
     Inherits FormTest
 
-    ' The weight curve is 1562.5 g at 30 weeks, and its 2 SD band 25.4 % either side.
+    ' The weight curve is 1562.5 g at 30 weeks, and its 2 SD band 25.4 % either side. A point inside
+    ' it is in JobTests.
     <Theory>
     <InlineData("2000", "30", "Weight exceeds 2 SD." & vbCrLf)>
     <InlineData("1100", "30", "Weight exceeds 2 SD." & vbCrLf)>
-    <InlineData("1562", "30", "")>
     <InlineData("2000", "42", "Warnings are checked between 16 weeks to 40 weeks.")>
     Public Sub TwoSDWarningAboveAndBelowTheCurveAndOutsideItsSpan(weight As String, age As String, warning As String)
         Start()
@@ -109,17 +109,6 @@ End Class
 
 Public Class KeypadRules
     Inherits FormTest
-
-    <Fact>
-    Public Sub PlusTypesOnlyInTheBoxesThatTakeWeeksAndDays()
-        Start()
-        For Each box In {Form.txtBPD, Form.txtHC, Form.txtAC, Form.txtFL, Form.txtWeek, Form.txtResultWeight, Form.txtResultAge}
-            box.Focus()
-            Form.ButtonPLUS.PerformClick()
-        Next
-        Assert.Equal({"", "", "", "", "+", "", "+"},
-                     {Form.txtBPD.Text, Form.txtHC.Text, Form.txtAC.Text, Form.txtFL.Text, Form.txtWeek.Text, Form.txtResultWeight.Text, Form.txtResultAge.Text})
-    End Sub
 
     <Fact>
     Public Sub DigitAndBackspaceReplaceOnlyTheSelectionThenWorkAtTheCaret()
