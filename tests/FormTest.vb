@@ -1,4 +1,4 @@
-' Form1 and its dialogs share the current folder (Fetal.ini) and one window thread.
+' Each test moves the current folder, where Form1 writes Fetal.ini, so they run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
