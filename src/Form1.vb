@@ -876,24 +876,28 @@ Public Class Form1
     ''' are filled.
     ''' </summary>
     Private Sub mnuRatios_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRatios.Click
-        Dim res As String = ""
-        If Not (txtFL.Text = "" Or txtBPD.Text = "") Then
-            res = "BPD / FL = " & CStr(Math.Round(CDbl(txtBPD.Text) / CDbl(txtFL.Text), 2))
-        End If
-        If Not (txtFL.Text = "" Or txtHC.Text = "") Then
-            res &= vbCrLf & "HC / FL = " & CStr(Math.Round(CDbl(txtHC.Text) / CDbl(txtFL.Text), 2))
-        End If
-        If Not (txtAC.Text = "" Or txtBPD.Text = "") Then
-            res &= vbCrLf & "BPD / AC = " & CStr(Math.Round(CDbl(txtBPD.Text) / CDbl(txtAC.Text), 2))
-        End If
-        If Not (txtAC.Text = "" Or txtHC.Text = "") Then
-            res &= vbCrLf & "HC / AC = " & CStr(Math.Round(CDbl(txtHC.Text) / CDbl(txtAC.Text), 2))
-        End If
-        If res <> "" Then
-            MsgBox(res, MsgBoxStyle.Information, "Fetal Biometry")
-        Else
-            MsgBox("Enter data first.", MsgBoxStyle.Information, "Fetal Biometry")
-        End If
+        Try
+            Dim res As String = ""
+            If Not (txtFL.Text = "" Or txtBPD.Text = "") Then
+                res = "BPD / FL = " & CStr(Math.Round(CDbl(txtBPD.Text) / CDbl(txtFL.Text), 2))
+            End If
+            If Not (txtFL.Text = "" Or txtHC.Text = "") Then
+                res &= vbCrLf & "HC / FL = " & CStr(Math.Round(CDbl(txtHC.Text) / CDbl(txtFL.Text), 2))
+            End If
+            If Not (txtAC.Text = "" Or txtBPD.Text = "") Then
+                res &= vbCrLf & "BPD / AC = " & CStr(Math.Round(CDbl(txtBPD.Text) / CDbl(txtAC.Text), 2))
+            End If
+            If Not (txtAC.Text = "" Or txtHC.Text = "") Then
+                res &= vbCrLf & "HC / AC = " & CStr(Math.Round(CDbl(txtHC.Text) / CDbl(txtAC.Text), 2))
+            End If
+            If res <> "" Then
+                MsgBox(res, MsgBoxStyle.Information, "Fetal Biometry")
+            Else
+                MsgBox("Enter data first.", MsgBoxStyle.Information, "Fetal Biometry")
+            End If
+        Catch
+            MsgBox("Invalid Parameters", MsgBoxStyle.Information, "Fetal Biometry")
+        End Try
     End Sub
 
     Private Sub btnDraw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDraw.Click

@@ -143,6 +143,8 @@ Public Class JobTests
         Form.txtFL.Text = "60"
         Form.txtAC.Text = "300"
         Assert.Equal({"BPD / FL = 1.33" & vbCrLf & "BPD / AC = 0.27"}, Click(Form.mnuRatios))
+        Form.txtBPD.Text = "80mm"
+        Assert.Equal({"Invalid Parameters"}, Click(Form.mnuRatios))
     End Sub
 
     <Fact>
