@@ -383,10 +383,11 @@ Public Class Form1
     End Sub
 
     Private Sub ShowGraph(ByVal Gname As String)
-        ' A new modal graph form is created on each menu click. Focus returns to the active input
-        ' box after it closes.
+        ' A new modal graph form is created on each menu click and disposed after it closes. Focus
+        ' returns to the active input box.
         frmGraph = New frmGraph(Me, Gname)
         frmGraph.ShowDialog()
+        frmGraph.Dispose()
         ActiveText.Focus()
     End Sub
 

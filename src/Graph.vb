@@ -62,7 +62,8 @@ Public Class Graph
 
 
     Public Sub DrawGraph()
-
+        ' The graph is drawn anew each time its window opens, so the last drawing is let go.
+        If Not bmp Is Nothing Then g.Dispose() : bmp.Dispose()
         bmp = New Bitmap(Me.Width, Me.Height)
         g = Graphics.FromImage(bmp)
         Dim b As New SolidBrush(Color.LightGray)
@@ -167,7 +168,9 @@ Public Class Graph
 
 
         If lastx > 0 And lasty > 0 Then g.FillEllipse(Brushes, CInt(lastx - 4), CInt(lasty - 4), 8, 8)
-        g.FillEllipse(New SolidBrush(Color.Brown), CInt(x - 4), CInt(y - 4), 8, 8)
+        Dim b As New SolidBrush(Color.Brown)
+        g.FillEllipse(b, CInt(x - 4), CInt(y - 4), 8, 8)
+        b.Dispose()
         lastx = x : lasty = y
         ShowResults(Age, Length)
     End Sub

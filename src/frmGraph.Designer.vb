@@ -2,6 +2,8 @@ Partial Class frmGraph
     Inherits System.Windows.Forms.Form
 
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The graph belongs to Form1 and opens again in the next window, so it is not disposed here.
+        Me.Controls.Remove(graph)
         MyBase.Dispose(disposing)
 
     End Sub
