@@ -11,6 +11,8 @@ Public MustInherit Class FormTest
     Private ReadOnly startFolder As String = Environment.CurrentDirectory
     Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Protected Form As Form1
+    ' Form1 writes the first-start date in this culture.
+    Protected Shared ReadOnly US As New Globalization.CultureInfo("en-US")
 
     Protected Sub New()
         Directory.CreateDirectory(Folder)

@@ -4,8 +4,6 @@
 Public Class JobTests
     Inherits FormTest
 
-    Private Shared ReadOnly US As New Globalization.CultureInfo("en-US")
-
     <Fact>
     Public Sub StartOpensTheMainWindowAndWritesTheTrialFile()
         Assert.Empty(Start())

@@ -163,8 +163,6 @@ End Class
 Public Class TrialRules
     Inherits FormTest
 
-    Private Shared ReadOnly US As New Globalization.CultureInfo("en-US")
-
     <Fact>
     Public Sub AStartWithinTheTrialLeavesTheBoxesEnabled()
         Dim ini = {"1", DateTime.Now.AddDays(-13).ToString(US)}
