@@ -6,16 +6,16 @@ Partial Class Form1
     End Sub
 
     Friend WithEvents Button8 As System.Windows.Forms.Button
-    Friend WithEvents Button10 As System.Windows.Forms.Button
+    Friend WithEvents Button0 As System.Windows.Forms.Button
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
     Friend WithEvents Button7 As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents Button6 As System.Windows.Forms.Button
-    Friend WithEvents Button5 As System.Windows.Forms.Button
     Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents Label5 As System.Windows.Forms.Label
@@ -66,14 +66,14 @@ Partial Class Form1
         Me.MenuItem7 = New System.Windows.Forms.MenuItem()
         Me.Button1 = New System.Windows.Forms.Button()
         Me.Button2 = New System.Windows.Forms.Button()
-        Me.Button3 = New System.Windows.Forms.Button()
-        Me.Button4 = New System.Windows.Forms.Button()
-        Me.Button5 = New System.Windows.Forms.Button()
         Me.Button6 = New System.Windows.Forms.Button()
+        Me.Button3 = New System.Windows.Forms.Button()
+        Me.Button5 = New System.Windows.Forms.Button()
+        Me.Button4 = New System.Windows.Forms.Button()
         Me.Button7 = New System.Windows.Forms.Button()
         Me.Button8 = New System.Windows.Forms.Button()
         Me.Button9 = New System.Windows.Forms.Button()
-        Me.Button10 = New System.Windows.Forms.Button()
+        Me.Button0 = New System.Windows.Forms.Button()
         Me.ButtonBS = New System.Windows.Forms.Button()
         Me.ButtonTab = New System.Windows.Forms.Button()
         Me.txtBPD = New System.Windows.Forms.TextBox()
@@ -130,17 +130,17 @@ Partial Class Form1
         Me.Button2.Size = New System.Drawing.Size(32, 32)
         Me.Button2.Text = "2"
         '
+        'Button6
+        '
+        Me.Button6.Location = New System.Drawing.Point(169, 37)
+        Me.Button6.Size = New System.Drawing.Size(32, 32)
+        Me.Button6.Text = "6"
+        '
         'Button3
         '
-        Me.Button3.Location = New System.Drawing.Point(169, 37)
+        Me.Button3.Location = New System.Drawing.Point(169, 5)
         Me.Button3.Size = New System.Drawing.Size(32, 32)
-        Me.Button3.Text = "6"
-        '
-        'Button4
-        '
-        Me.Button4.Location = New System.Drawing.Point(169, 5)
-        Me.Button4.Size = New System.Drawing.Size(32, 32)
-        Me.Button4.Text = "3"
+        Me.Button3.Text = "3"
         '
         'Button5
         '
@@ -148,11 +148,11 @@ Partial Class Form1
         Me.Button5.Size = New System.Drawing.Size(32, 32)
         Me.Button5.Text = "5"
         '
-        'Button6
+        'Button4
         '
-        Me.Button6.Location = New System.Drawing.Point(105, 37)
-        Me.Button6.Size = New System.Drawing.Size(32, 32)
-        Me.Button6.Text = "4"
+        Me.Button4.Location = New System.Drawing.Point(105, 37)
+        Me.Button4.Size = New System.Drawing.Size(32, 32)
+        Me.Button4.Text = "4"
         '
         'Button7
         '
@@ -172,11 +172,11 @@ Partial Class Form1
         Me.Button9.Size = New System.Drawing.Size(32, 32)
         Me.Button9.Text = "9"
         '
-        'Button10
+        'Button0
         '
-        Me.Button10.Location = New System.Drawing.Point(105, 101)
-        Me.Button10.Size = New System.Drawing.Size(32, 32)
-        Me.Button10.Text = "0"
+        Me.Button0.Location = New System.Drawing.Point(105, 101)
+        Me.Button0.Size = New System.Drawing.Size(32, 32)
+        Me.Button0.Text = "0"
         '
         'ButtonBS
         '
@@ -340,7 +340,7 @@ Partial Class Form1
         '
         Me.BackColor = System.Drawing.Color.LightGray
         Me.Controls.Add(Me.btnDraw)
-        Me.Controls.Add(Me.Button10)
+        Me.Controls.Add(Me.Button0)
         Me.Controls.Add(Me.Label6)
         Me.Controls.Add(Me.txtWarnings)
         Me.Controls.Add(Me.Label10)
@@ -366,11 +366,11 @@ Partial Class Form1
         Me.Controls.Add(Me.Button8)
         Me.Controls.Add(Me.Button7)
         Me.Controls.Add(Me.Button5)
-        Me.Controls.Add(Me.Button3)
+        Me.Controls.Add(Me.Button6)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.Button3)
         Me.Controls.Add(Me.Button4)
-        Me.Controls.Add(Me.Button6)
         Me.Controls.Add(Me.Label11)
         Me.Controls.Add(Me.Label1)
         Me.Menu = Me.MainMenu1

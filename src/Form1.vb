@@ -82,7 +82,7 @@ Public Class Form1
     End Sub
 
     Private Sub NumPad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click, Button2.Click, _
-   Button3.Click, Button4.Click, Button5.Click, Button6.Click, Button7.Click, Button8.Click, Button9.Click, Button10.Click, ButtonPLUS.Click
+   Button6.Click, Button3.Click, Button5.Click, Button4.Click, Button7.Click, Button8.Click, Button9.Click, Button0.Click, ButtonPLUS.Click
         Dim but As Button = sender
         Dim c As Short
         With ActiveText

@@ -25,8 +25,8 @@ Public Class JobTests
         Start()
         Form.txtAC.Focus()
         Assert.Equal(Color.RosyBrown, Form.btnCalc.BackColor)
-        Form.Button4.PerformClick()
-        Form.Button10.PerformClick()
+        Form.Button3.PerformClick()
+        Form.Button0.PerformClick()
         Form.txtAC.SelectionStart = 1
         Form.Button5.PerformClick()
         Form.ButtonPLUS.PerformClick()
