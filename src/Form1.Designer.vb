@@ -32,14 +32,14 @@ Partial Class Form1
     Friend WithEvents ButtonTab As System.Windows.Forms.Button
     Friend WithEvents ButtonPLUS As System.Windows.Forms.Button
     Friend WithEvents btnCalc As System.Windows.Forms.Button
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuGraphs As System.Windows.Forms.MenuItem
     Friend WithEvents btnDraw As System.Windows.Forms.Button
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuBPD As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAC As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHC As System.Windows.Forms.MenuItem
     Friend WithEvents Button9 As System.Windows.Forms.Button
-    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFL As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuWeight As System.Windows.Forms.MenuItem
     Friend WithEvents txtResultWeight As System.Windows.Forms.TextBox
     Friend WithEvents txtResultAge As System.Windows.Forms.TextBox
     Friend WithEvents txtWeek As System.Windows.Forms.TextBox
@@ -49,21 +49,21 @@ Partial Class Form1
     Friend WithEvents mnuRatios As System.Windows.Forms.MenuItem
     Friend WithEvents mnuClear As System.Windows.Forms.MenuItem
     Friend WithEvents Timer As System.Windows.Forms.Timer
-    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuRegister As System.Windows.Forms.MenuItem
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     Private Sub InitializeComponent()
         Me.MainMenu1 = New System.Windows.Forms.MainMenu()
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem6 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem5 = New System.Windows.Forms.MenuItem()
+        Me.mnuGraphs = New System.Windows.Forms.MenuItem()
+        Me.mnuWeight = New System.Windows.Forms.MenuItem()
+        Me.mnuBPD = New System.Windows.Forms.MenuItem()
+        Me.mnuHC = New System.Windows.Forms.MenuItem()
+        Me.mnuAC = New System.Windows.Forms.MenuItem()
+        Me.mnuFL = New System.Windows.Forms.MenuItem()
         Me.mnuClear = New System.Windows.Forms.MenuItem()
         Me.mnuRatios = New System.Windows.Forms.MenuItem()
-        Me.MenuItem7 = New System.Windows.Forms.MenuItem()
+        Me.mnuRegister = New System.Windows.Forms.MenuItem()
         Me.Button1 = New System.Windows.Forms.Button()
         Me.Button2 = New System.Windows.Forms.Button()
         Me.Button6 = New System.Windows.Forms.Button()
@@ -99,24 +99,24 @@ Partial Class Form1
         Me.Label11 = New System.Windows.Forms.Label()
         Me.Timer = New System.Windows.Forms.Timer()
         Me.btnDraw = New System.Windows.Forms.Button()
-        Me.MainMenu1.MenuItems.Add(Me.MenuItem1)
+        Me.MainMenu1.MenuItems.Add(Me.mnuGraphs)
         Me.MainMenu1.MenuItems.Add(Me.mnuClear)
         Me.MainMenu1.MenuItems.Add(Me.mnuRatios)
-        Me.MainMenu1.MenuItems.Add(Me.MenuItem7)
-        Me.MenuItem1.MenuItems.Add(Me.MenuItem6)
-        Me.MenuItem1.MenuItems.Add(Me.MenuItem2)
-        Me.MenuItem1.MenuItems.Add(Me.MenuItem4)
-        Me.MenuItem1.MenuItems.Add(Me.MenuItem3)
-        Me.MenuItem1.MenuItems.Add(Me.MenuItem5)
-        Me.MenuItem1.Text = "Graphs"
-        Me.MenuItem6.Text = "Weight"
-        Me.MenuItem2.Text = "BPD"
-        Me.MenuItem4.Text = "HC"
-        Me.MenuItem3.Text = "AC"
-        Me.MenuItem5.Text = "FL"
+        Me.MainMenu1.MenuItems.Add(Me.mnuRegister)
+        Me.mnuGraphs.MenuItems.Add(Me.mnuWeight)
+        Me.mnuGraphs.MenuItems.Add(Me.mnuBPD)
+        Me.mnuGraphs.MenuItems.Add(Me.mnuHC)
+        Me.mnuGraphs.MenuItems.Add(Me.mnuAC)
+        Me.mnuGraphs.MenuItems.Add(Me.mnuFL)
+        Me.mnuGraphs.Text = "Graphs"
+        Me.mnuWeight.Text = "Weight"
+        Me.mnuBPD.Text = "BPD"
+        Me.mnuHC.Text = "HC"
+        Me.mnuAC.Text = "AC"
+        Me.mnuFL.Text = "FL"
         Me.mnuClear.Text = "Clear"
         Me.mnuRatios.Text = "Ratios"
-        Me.MenuItem7.Text = "Register"
+        Me.mnuRegister.Text = "Register"
         '
         'Button1
         '

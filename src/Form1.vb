@@ -64,7 +64,7 @@ Public Class Form1
             txtFL.Enabled = False
             txtResultAge.Enabled = False
             txtResultWeight.Enabled = False
-            Me.MenuItem1.Enabled = False
+            Me.mnuGraphs.Enabled = False
         ElseIf Reg.RegStatus = Registration.RegisterResult.Registered Then
             Me.MinimizeBox = True
             ' Only needed right after registering in a session that started expired, to re-enable
@@ -76,7 +76,7 @@ Public Class Form1
                 txtFL.Enabled = True
                 txtResultAge.Enabled = True
                 txtResultWeight.Enabled = True
-                Me.MenuItem1.Enabled = True
+                Me.mnuGraphs.Enabled = True
             End If
         End If
     End Sub
@@ -377,7 +377,7 @@ Public Class Form1
     ''' The menu caption doubles as the graph name, so renaming a caption has to match the name
     ''' given to its Graph.
     ''' </summary>
-    Private Sub MenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click, MenuItem3.Click, MenuItem4.Click, MenuItem5.Click, MenuItem6.Click
+    Private Sub MenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBPD.Click, mnuAC.Click, mnuHC.Click, mnuFL.Click, mnuWeight.Click
         Dim menuiten As MenuItem = sender
         ShowGraph(menuiten.Text)
     End Sub
@@ -858,7 +858,7 @@ Public Class Form1
         ActiveText.Focus()
     End Sub
 
-    Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
+    Private Sub mnuRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRegister.Click
         If Reg.RegStatus = Registration.RegisterResult.Registered Then
             MsgBox("Software registered.", MsgBoxStyle.Information, "Fetal Biometry")
         Else

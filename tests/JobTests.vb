@@ -8,7 +8,7 @@ Public Class JobTests
     Public Sub StartOpensTheMainWindowAndWritesTheTrialFile()
         Assert.Empty(Start())
         Assert.Equal({"Graphs", "Clear", "Ratios", "Register"}, Form.MainMenu1.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
-        Assert.Equal({"Weight", "BPD", "HC", "AC", "FL"}, Form.MenuItem1.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
+        Assert.Equal({"Weight", "BPD", "HC", "AC", "FL"}, Form.mnuGraphs.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
         For Each box In {Form.txtBPD, Form.txtHC, Form.txtAC, Form.txtFL, Form.txtWeek, Form.txtResultWeight, Form.txtResultAge, Form.txtWarnings}
             Assert.True(box.Visible AndAlso box.Enabled)
         Next
@@ -52,10 +52,10 @@ Public Class JobTests
         Assert.Equal("34 + 6", Form.txtResultAge.Text)
         Assert.Equal("Results(Hadlock)", Form.lblResults.Text)
         Assert.Equal("", Form.txtWarnings.Text)
-        Assert.Equal("Weight: 2540 g", GraphTexts(Form.MenuItem6)(2))
-        Assert.Equal("Length: 300 mm", GraphTexts(Form.MenuItem3)(2))
-        Assert.Equal("Length: 70 mm", GraphTexts(Form.MenuItem5)(2))
-        Assert.Equal("", GraphTexts(Form.MenuItem2)(2))
+        Assert.Equal("Weight: 2540 g", GraphTexts(Form.mnuWeight)(2))
+        Assert.Equal("Length: 300 mm", GraphTexts(Form.mnuAC)(2))
+        Assert.Equal("Length: 70 mm", GraphTexts(Form.mnuFL)(2))
+        Assert.Equal("", GraphTexts(Form.mnuBPD)(2))
     End Sub
 
     <Fact>
@@ -84,8 +84,8 @@ Public Class JobTests
         Form.txtResultAge.Text = "30+2"
         Assert.Equal({"Point drawn"}, Click(Form.btnDraw))
         Assert.Equal("", Form.txtWarnings.Text)
-        Assert.Equal({"Weight", "Age: 30 + 2", "Weight: 1500 g"}, GraphTexts(Form.MenuItem6))
-        Assert.Equal({"AC", "", ""}, GraphTexts(Form.MenuItem3))
+        Assert.Equal({"Weight", "Age: 30 + 2", "Weight: 1500 g"}, GraphTexts(Form.mnuWeight))
+        Assert.Equal({"AC", "", ""}, GraphTexts(Form.mnuAC))
     End Sub
 
     <Fact>
@@ -95,7 +95,7 @@ Public Class JobTests
         Form.txtAC.Text = "280"
         Click(Form.btnCalc)
         Dim curve, point As Integer
-        Click(Form.MenuItem2, Sub(f)
+        Click(Form.mnuBPD, Sub(f)
                                   Dim graph = f.Controls.OfType(Of Graph).Single()
                                   Assert.Equal("BPD", CType(f, frmGraph).Label1.Text)
                                   Assert.Equal("Age: 32 + 0", graph.lblAge.Text)
@@ -128,7 +128,7 @@ Public Class JobTests
             Assert.Equal("", box.Text)
         Next
         Assert.False(Form.Timer.Enabled)
-        For Each item In Form.MenuItem1.MenuItems.Cast(Of MenuItem)()
+        For Each item In Form.mnuGraphs.MenuItems.Cast(Of MenuItem)()
             Assert.Equal("", GraphTexts(item)(1))
         Next
     End Sub
@@ -150,7 +150,7 @@ Public Class JobTests
         Start()
         Dim closed As Boolean
         ' 12345 is no key for any ID: the ID is a multiple of 13 and 26 gives 8896, 39 gives 19907.
-        Dim messages = Click(Form.MenuItem7, Sub(f)
+        Dim messages = Click(Form.mnuRegister, Sub(f)
                                                  Dim dlg = CType(f, frmRegister)
                                                  Assert.Equal(New Registration().FindDeviceId().ToString(), dlg.txtID.Text)
                                                  Assert.NotEqual("13", dlg.txtID.Text)
@@ -176,8 +176,8 @@ Public Class JobTests
         For Each box In {Form.txtBPD, Form.txtHC, Form.txtAC, Form.txtFL, Form.txtResultWeight, Form.txtResultAge}
             Assert.False(box.Enabled)
         Next
-        Assert.False(Form.MenuItem1.Enabled)
-        Assert.True(Form.txtWeek.Enabled AndAlso Form.mnuClear.Enabled AndAlso Form.mnuRatios.Enabled AndAlso Form.MenuItem7.Enabled)
+        Assert.False(Form.mnuGraphs.Enabled)
+        Assert.True(Form.txtWeek.Enabled AndAlso Form.mnuClear.Enabled AndAlso Form.mnuRatios.Enabled AndAlso Form.mnuRegister.Enabled)
     End Sub
 
 End Class

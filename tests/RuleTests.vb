@@ -54,7 +54,7 @@ Public Class CalcRules
         Assert.Equal({"Warnings and Graph`s points are related to the Known Age entered."}, Click(Form.btnCalc))
         Assert.Equal("34 + 6", Form.txtResultAge.Text)
         Assert.Equal(warnings, Form.txtWarnings.Text)
-        Assert.Equal(graphAge, GraphTexts(Form.MenuItem3)(1))
+        Assert.Equal(graphAge, GraphTexts(Form.mnuAC)(1))
         Assert.True(Form.Timer.Enabled)
     End Sub
 
@@ -88,7 +88,7 @@ Public Class DrawRules
         Form.txtResultWeight.Text = weight
         Form.txtResultAge.Text = age
         Assert.StartsWith(message, Click(Form.btnDraw).Single())
-        Assert.Equal("", GraphTexts(Form.MenuItem6)(1))
+        Assert.Equal("", GraphTexts(Form.mnuWeight)(1))
     End Sub
 
     <Fact>
@@ -102,7 +102,7 @@ Public Class DrawRules
         Form.txtResultWeight.Text = "2540"
         Form.txtResultAge.Text = "34 + 6"
         Assert.Equal({"Point drawn"}, Click(Form.btnDraw))
-        Assert.Equal("Age: 34 + 6", GraphTexts(Form.MenuItem6)(1))
+        Assert.Equal("Age: 34 + 6", GraphTexts(Form.mnuWeight)(1))
     End Sub
 
 End Class
@@ -168,7 +168,7 @@ Public Class TrialRules
         Dim ini = {"1", DateTime.Now.AddDays(-13).ToString(US)}
         Assert.Empty(Start(ini))
         Assert.Equal(ini, File.ReadAllLines("Fetal.ini"))
-        Assert.True(Form.txtBPD.Enabled AndAlso Form.txtResultAge.Enabled AndAlso Form.MenuItem1.Enabled)
+        Assert.True(Form.txtBPD.Enabled AndAlso Form.txtResultAge.Enabled AndAlso Form.mnuGraphs.Enabled)
     End Sub
 
     ' Code 3 holds a key, and 12345 is no key for any device ID.
@@ -177,7 +177,7 @@ Public Class TrialRules
     <InlineData("3", "12345")>
     Public Sub AnExpiredOrWronglyRegisteredFileStartsExpired(code As String, line As String)
         Assert.StartsWith("Trial period expired.", Start(code, line).Single())
-        Assert.False(Form.txtAC.Enabled OrElse Form.txtResultWeight.Enabled OrElse Form.MenuItem1.Enabled)
+        Assert.False(Form.txtAC.Enabled OrElse Form.txtResultWeight.Enabled OrElse Form.mnuGraphs.Enabled)
         Assert.True(Form.txtWeek.Enabled)
     End Sub
 
