@@ -6,6 +6,6 @@ Partial Class Graph
     End Sub
 
     Friend WithEvents lblAge As New Label
-    Friend WithEvents WeightLabel As New Label
+    Friend WithEvents lblValue As New Label
 
 End Class

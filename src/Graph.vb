@@ -9,8 +9,8 @@ Public Class Graph
 
     Private bmp As Bitmap
     Private g As Graphics
-    Private Brushes As New SolidBrush(Color.Black)
-    Private pens As New Pen(Color.Black)
+    Private blackBrush As New SolidBrush(Color.Black)
+    Private blackPen As New Pen(Color.Black)
     Private Marginx As Short = 40
     Private Marginy As Short = 30
     Private lastx, lasty As Single
@@ -27,12 +27,12 @@ Public Class Graph
                     ByVal trulery As String, ByVal gleft As Short, ByVal gtop As Short, ByVal tFont As Font, ByVal tfrm As Form1)
         MyBase.New()
         f = tFont
-        WeightLabel.ForeColor = Color.Black
-        WeightLabel.BackColor = Color.LightGray
-        WeightLabel.Location = New System.Drawing.Point(55, 20)
-        WeightLabel.Size = New System.Drawing.Size(100, 14)
-        WeightLabel.Text = "Length:"
-        WeightLabel.Visible = False
+        lblValue.ForeColor = Color.Black
+        lblValue.BackColor = Color.LightGray
+        lblValue.Location = New System.Drawing.Point(55, 20)
+        lblValue.Size = New System.Drawing.Size(100, 14)
+        lblValue.Text = "Length:"
+        lblValue.Visible = False
         frm = tfrm
         lblAge.ForeColor = Color.Black
         lblAge.Location = New System.Drawing.Point(55, 6)
@@ -41,7 +41,7 @@ Public Class Graph
         lblAge.BackColor = Color.LightGray
         lblAge.Visible = False
 
-        Me.Controls.Add(WeightLabel)
+        Me.Controls.Add(lblValue)
         Me.Controls.Add(lblAge)
 
         RulerYstep = trulerystep
@@ -49,9 +49,9 @@ Public Class Graph
         rulerXname = trulerx
         rulerYname = trulery
         Gname = Name
-        Me.Top = CInt(gtop)
-        Me.Width = CInt(width)
-        Me.Height = CInt(height)
+        Me.Top = gtop
+        Me.Width = width
+        Me.Height = height
         MaxX = tMaxX : MaxY = tMaxY
         MinX = tMinX : MinY = tMinY
         maxI = tmaxI
@@ -69,7 +69,7 @@ Public Class Graph
         Dim b As New SolidBrush(Color.LightGray)
         g.FillRectangle(b, 0, 0, Me.Width, Me.Height)
         b.Dispose()
-        drawGRAPHout()
+        drawGraphOut()
         drawGraphIn()
         Dim i As Short
         For i = 0 To pntI - 1
@@ -81,9 +81,9 @@ Public Class Graph
         Dim i As Short
         Dim inc As Short = 1
         Dim sdtop, sdbtm, y As Single
-        Dim lSDtop As New Pen(Color.Black)
-        Dim lSDbtm As New Pen(Color.DimGray)
-        Dim x1, y11, sdtop1, sdbtm1 As Single
+        Dim meanPen As New Pen(Color.Black)
+        Dim sdPen As New Pen(Color.DimGray)
+        Dim x1, y1, sdtop1, sdbtm1 As Single
         While i < maxI + inc
             If i > maxI Then i = maxI
             Dim x As Single = ((Data(i).Week - MinX) / (MaxX - MinX) * (Me.Width - Marginx) + Marginx)
@@ -92,18 +92,18 @@ Public Class Graph
             sdbtm = Me.Height - Marginy - ((Data(i).length * (1 - sdMean / 100) - MinY) / (MaxY - MinY) * (Me.Height - Marginy))
             If Data(i).Week > MinX Then
                 inc = 2
-                If x1 > 0 And y11 > 0 Then
-                    g.DrawLine(lSDtop, CInt(x), CInt(y), CInt(x1), CInt(y11))
-                    g.DrawLine(lSDbtm, CInt(x), CInt(sdtop), CInt(x1), CInt(sdtop1))
-                    g.DrawLine(lSDbtm, CInt(x), CInt(sdbtm), CInt(x1), CInt(sdbtm1))
+                If x1 > 0 And y1 > 0 Then
+                    g.DrawLine(meanPen, CInt(x), CInt(y), CInt(x1), CInt(y1))
+                    g.DrawLine(sdPen, CInt(x), CInt(sdtop), CInt(x1), CInt(sdtop1))
+                    g.DrawLine(sdPen, CInt(x), CInt(sdbtm), CInt(x1), CInt(sdbtm1))
                 End If
 
             End If
             If Data(i).Week > MaxX Then Exit While
-            x1 = x : y11 = y : sdtop1 = sdtop : sdbtm1 = sdbtm
+            x1 = x : y1 = y : sdtop1 = sdtop : sdbtm1 = sdbtm
             i += inc
         End While
-        lSDbtm.Dispose() : lSDtop.Dispose()
+        sdPen.Dispose() : meanPen.Dispose()
     End Sub
 
     Private Sub Graph_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
@@ -112,42 +112,42 @@ Public Class Graph
 
     End Sub
 
-    Private Sub drawGRAPHout()
-        Dim l1 As New Pen(Color.Black)
-        Dim l2 As New Pen(Color.DarkGray)
+    Private Sub drawGraphOut()
+        Dim axisPen As New Pen(Color.Black)
+        Dim gridPen As New Pen(Color.DarkGray)
 
-        Dim flag1 As Boolean
+        Dim showLabel As Boolean
 
-        flag1 = True
+        showLabel = True
 
-        g.DrawLine(l1, Marginx, Me.Height - Marginy, Me.Width, Me.Height - Marginy)
+        g.DrawLine(axisPen, Marginx, Me.Height - Marginy, Me.Width, Me.Height - Marginy)
         ' vertical line
-        g.DrawLine(l1, Marginx, Me.Height - Marginy, Marginx, 0)
+        g.DrawLine(axisPen, Marginx, Me.Height - Marginy, Marginx, 0)
 
-        l1.Color = Color.Black
+        axisPen.Color = Color.Black
 
-        Dim x3 As Single
-        For lSet As Single = 16 To 40
-            x3 = (Marginx + (((lSet - 16) / 24.8) * (Me.Width - Marginx)))
-            g.DrawLine(pens, CInt(x3), Me.Height - Marginy, CInt(x3), Me.Height - Marginy + 5)
-            If lSet / 4 = Math.Round(lSet / 4) Then
-                g.DrawString(lSet.ToString, f, Brushes, CSng(x3 - 8), CSng(Me.Height - Marginy + 8))
-                If lSet > MinX Then g.DrawLine(l2, CInt(x3), Me.Height - Marginy - 1, CInt(x3), 0)
+        Dim x As Single
+        For week As Single = 16 To 40
+            x = (Marginx + (((week - 16) / 24.8) * (Me.Width - Marginx)))
+            g.DrawLine(blackPen, CInt(x), Me.Height - Marginy, CInt(x), Me.Height - Marginy + 5)
+            If week / 4 = Math.Round(week / 4) Then
+                g.DrawString(week.ToString, f, blackBrush, x - 8, Me.Height - Marginy + 8)
+                If week > MinX Then g.DrawLine(gridPen, CInt(x), Me.Height - Marginy - 1, CInt(x), 0)
             End If
         Next
         For y As Single = MinY To MaxY Step RulerYstep
             Dim y2 As Single = (Me.Height - Marginy - (((y - MinY) / (MaxY - MinY)) * (Me.Height - Marginy)))
-            g.DrawLine(pens, Marginx, CInt(y2), Marginx - 5, CInt(y2))
-            If flag1 And y < MaxY Then
-                g.DrawString(y.ToString, f, Brushes, (Marginx - 6 - y.ToString.Length * 8), y2 - 6)
-                If y > MinY Then g.DrawLine(l2, Marginx + 1, CInt(y2), Me.Width, CInt(y2))
-                flag1 = False
+            g.DrawLine(blackPen, Marginx, CInt(y2), Marginx - 5, CInt(y2))
+            If showLabel And y < MaxY Then
+                g.DrawString(y.ToString, f, blackBrush, (Marginx - 6 - y.ToString.Length * 8), y2 - 6)
+                If y > MinY Then g.DrawLine(gridPen, Marginx + 1, CInt(y2), Me.Width, CInt(y2))
+                showLabel = False
             Else
-                flag1 = True
+                showLabel = True
             End If
         Next
 
-        l1.Dispose() : l2.Dispose()
+        axisPen.Dispose() : gridPen.Dispose()
         Me.Refresh()
 
     End Sub
@@ -157,8 +157,7 @@ Public Class Graph
         Me.pnt(pntI).Age = Age
         Me.pnt(pntI).Length = Length
         pntI += 1
-        Dim z As String = CheckData(Age, Length)
-        Return z
+        Return CheckData(Age, Length)
     End Function
 
     Private Sub DrawPoint(ByVal Age As Single, ByVal Length As Single)
@@ -167,7 +166,7 @@ Public Class Graph
         Dim y As Single = Me.Height - Marginy - (((Length - MinY) / (MaxY - MinY)) * (Me.Height - Marginy))
 
 
-        If lastx > 0 And lasty > 0 Then g.FillEllipse(Brushes, CInt(lastx - 4), CInt(lasty - 4), 8, 8)
+        If lastx > 0 And lasty > 0 Then g.FillEllipse(blackBrush, CInt(lastx - 4), CInt(lasty - 4), 8, 8)
         Dim b As New SolidBrush(Color.Brown)
         g.FillEllipse(b, CInt(x - 4), CInt(y - 4), 8, 8)
         b.Dispose()
@@ -193,9 +192,9 @@ Public Class Graph
 
         Interp = Data(i - 1).length + ((Age - Data(i - 1).Week) / (Data(i).Week - Data(i - 1).Week) * (Data(i).length - Data(i - 1).length))
         If length > Interp * (sdMean / 100 + 1) Then
-            Return Gname & " exceeds 2 SD." & Chr(13) & Chr(10)
+            Return Gname & " exceeds 2 SD." & vbCrLf
         ElseIf length < Interp * (1 - sdMean / 100) Then
-            Return Gname & " exceeds 2 SD." & Chr(13) & Chr(10)
+            Return Gname & " exceeds 2 SD." & vbCrLf
         Else
             Return ""
         End If
@@ -203,19 +202,19 @@ Public Class Graph
 
     Private Sub ShowResults(ByVal Age As Single, ByVal Length As Single)
         lblAge.Visible = True
-        WeightLabel.Visible = True
+        lblValue.Visible = True
         lblAge.Text = "Age: " & CStr(Int(Age)) & " + " & CStr(Math.Round((Age - Int(Age)) * 7))
         If rulerYname = "g" Then
-            WeightLabel.Text = "Weight: " & CStr(Math.Round(Length)) & " " & rulerYname
+            lblValue.Text = "Weight: " & CStr(Math.Round(Length)) & " " & rulerYname
         Else
-            WeightLabel.Text = "Length: " & CStr(Math.Round(Length)) & " " & rulerYname
+            lblValue.Text = "Length: " & CStr(Math.Round(Length)) & " " & rulerYname
         End If
 
     End Sub
 
     Private Sub ClearResults()
         lblAge.Visible = False
-        WeightLabel.Visible = False
+        lblValue.Visible = False
     End Sub
 
     Public Sub ClearData()

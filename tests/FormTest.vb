@@ -85,7 +85,7 @@ Public MustInherit Class FormTest
         Click(item, Sub(f)
                         Dim graph = f.Controls.OfType(Of Graph).Single()
                         texts = {CType(f, frmGraph).Label1.Text, If(graph.lblAge.Visible, graph.lblAge.Text, ""),
-                                 If(graph.WeightLabel.Visible, graph.WeightLabel.Text, "")}
+                                 If(graph.lblValue.Visible, graph.lblValue.Text, "")}
                     End Sub)
         Return texts
     End Function

@@ -99,7 +99,7 @@ Public Class JobTests
                                   Dim graph = f.Controls.OfType(Of Graph).Single()
                                   Assert.Equal("BPD", CType(f, frmGraph).Label1.Text)
                                   Assert.Equal("Age: 32 + 0", graph.lblAge.Text)
-                                  Assert.Equal("Length: 80 mm", graph.WeightLabel.Text)
+                                  Assert.Equal("Length: 80 mm", graph.lblValue.Text)
                                   Using shot As New Bitmap(graph.Width, graph.Height)
                                       graph.DrawToBitmap(shot, New Rectangle(0, 0, graph.Width, graph.Height))
                                       For x = 0 To shot.Width - 1
