@@ -327,8 +327,7 @@ Public Class Form1
     Private Function AgetoWeeks(ByVal age As Single) As String
         ' Whole weeks, then the fraction of a week times 7, truncated rather than rounded. 34.97
         ' gives "34 + 6" because 0.97 * 7 = 6.79.
-        Dim winweeks As String = Int(age) & " + " & CStr(Int((age - Int(age)) * 7))
-        Return winweeks
+        Return Int(age) & " + " & CStr(Int((age - Int(age)) * 7))
     End Function
     ''' <summary>
     ''' Reverse of AgetoWeeks. "34+6" gives 34 + 6/7, about 34.86. Text without a "+" is read as
