@@ -1,5 +1,5 @@
 ''' <summary>
-''' One test a job of ../shared/jobs.md, through Form1 as the program joins it.
+''' One test for each task that the program does for its user, through Form1 as the program starts it.
 ''' </summary>
 Public Class JobTests
     Inherits FormTest

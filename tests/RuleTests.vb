@@ -1,5 +1,5 @@
 ''' <summary>
-''' The rules, branches and error paths that the jobs rest on.
+''' The rules, branches and error paths that the tasks in JobTests rest on.
 ''' </summary>
 Public Class CalcRules
     Inherits FormTest
