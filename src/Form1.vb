@@ -40,10 +40,10 @@ Public Class Form1
         ' Each Graph is named after the menu caption that opens it. ShowGraph passes that caption
         ' through to frmGraph.
         graphWeight = New Graph("Weight", 227, 268, dataWeight, 16, 40.8, 0, 4400, 70, 200, "Age (Weeks)", "g", 1, 20, Label1.Font, Me)
-        graphAC = New Graph("AC", 227, 268, dataac, 16, 40.8, 50, 520, 70, 25, "Age (Weeks)", "mm", 1, 20, Label1.Font, Me)
-        graphFL = New Graph("FL", 227, 268, datafl, 16, 40.8, 10, 105, 73, 5, "Age (Weeks)", "mm", 1, 20, Label1.Font, Me)
-        graphHC = New Graph("HC", 227, 268, datahc, 16, 40.8, 80, 440, 56, 20, "Age (Weeks)", "mm", 1, 20, Label1.Font, Me)
-        graphBPD = New Graph("BPD", 227, 268, databpd, 16, 40.8, 20, 125, 87, 5, "Age (Weeks)", "mm", 1, 20, Label1.Font, Me)
+        graphAC = New Graph("AC", 227, 268, dataac, 16, 40.8, 50, 520, dataac(0).maxI, 25, "Age (Weeks)", "mm", 1, 20, Label1.Font, Me)
+        graphFL = New Graph("FL", 227, 268, datafl, 16, 40.8, 10, 105, datafl(0).maxI, 5, "Age (Weeks)", "mm", 1, 20, Label1.Font, Me)
+        graphHC = New Graph("HC", 227, 268, datahc, 16, 40.8, 80, 440, datahc(0).maxI, 20, "Age (Weeks)", "mm", 1, 20, Label1.Font, Me)
+        graphBPD = New Graph("BPD", 227, 268, databpd, 16, 40.8, 20, 125, databpd(0).maxI, 5, "Age (Weeks)", "mm", 1, 20, Label1.Font, Me)
         txtBPD.Focus()
 
         ' The trial check runs last, after the controls and graphs exist, because an expired trial
