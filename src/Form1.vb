@@ -343,7 +343,7 @@ Public Class Form1
             Dim c As Char
             For i = 0 To weeks.Length - 1
                 c = weeks(i)
-                If CStr(c) = "+" Then
+                If c = "+" Then
                     l = i
                     Exit For
                 End If
