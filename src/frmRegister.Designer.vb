@@ -10,7 +10,7 @@ Partial Class frmRegister
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
     Friend WithEvents btnRegister As System.Windows.Forms.Button
     Friend WithEvents txtKey As System.Windows.Forms.TextBox
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.MenuItem
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents btnCancel As System.Windows.Forms.Button
@@ -20,7 +20,7 @@ Partial Class frmRegister
         Me.Label1 = New System.Windows.Forms.Label()
         Me.txtID = New System.Windows.Forms.TextBox()
         Me.MainMenu1 = New System.Windows.Forms.MainMenu()
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
+        Me.mnuHelp = New System.Windows.Forms.MenuItem()
         Me.txtKey = New System.Windows.Forms.TextBox()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.btnCancel = New System.Windows.Forms.Button()
@@ -42,11 +42,11 @@ Partial Class frmRegister
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.Add(Me.MenuItem1)
+        Me.MainMenu1.MenuItems.Add(Me.mnuHelp)
         '
-        'MenuItem1
+        'mnuHelp
         '
-        Me.MenuItem1.Text = "Help"
+        Me.mnuHelp.Text = "Help"
         '
         'txtKey
         '

@@ -35,7 +35,7 @@ Public Class frmRegister
 
     End Sub
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+    Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
         Dim MsgStr As String = "After purhcasing the software (www.pocketgear.com), you`ll recieve an E-mail." & vbCrLf
         MsgStr &= "Send the number written in the ""Your ID"" field to the E-mail." & vbCrLf
         MsgStr &= "Enter the key you recieved in the ""Key"" field."

@@ -158,7 +158,7 @@ Public Class JobTests
                                                  dlg.btnRegister.PerformClick()
                                                  dlg.txtKey.Text = ""
                                                  dlg.btnRegister.PerformClick()
-                                                 dlg.MenuItem1.PerformClick()
+                                                 dlg.mnuHelp.PerformClick()
                                                  AddHandler dlg.FormClosed, Sub() closed = True
                                                  dlg.btnCancel.PerformClick()
                                              End Sub)
